@@ -8,7 +8,7 @@ Imports Microsoft.Win32
 
 Public Class Form1
 
-    Dim rkApp As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\\Microsoft\\Windows\\CurrentVersion\\Run", True)
+    Dim rkApp As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
     Dim anahtar As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
     Dim LisansYol As String = ""
     Dim LisansNo As String = ""
