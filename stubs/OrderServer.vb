@@ -1,7 +1,8 @@
 ' Stand-in for the order server at printer.mivilio.example, which cannot be had here; not the real
-' server. Started as "mono OrderServer.exe PORT FOLDER", it listens on 127.0.0.1:PORT and takes
-' requests in proxy form (the program reaches it through http_proxy). FOLDER holds one folder per
-' licence number with that licence's order files, and any other file that an order points at.
+' server. Started as "mono OrderServer.exe PORT FOLDER", it listens on 127.0.0.1:PORT, takes
+' requests in proxy form (the program reaches it through http_proxy) and writes each requested
+' path. FOLDER holds one folder per licence number with that licence's order files, and any other
+' file that an order points at.
 Module OrderServer
 
     Dim klasor As String
@@ -12,6 +13,7 @@ Module OrderServer
         klasor = args(1)
         Dim dinleyici As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, CInt(args(0)))
         dinleyici.Start()
+        Console.WriteLine("Listening on " & dinleyici.LocalEndpoint.ToString())
 
         Do
             Using istemci = dinleyici.AcceptTcpClient(), akis = istemci.GetStream()
@@ -21,6 +23,7 @@ Module OrderServer
                 Loop
 
                 Dim yol As String = Uri.UnescapeDataString(New Uri(New Uri("http://localhost/"), istek(1)).AbsolutePath)
+                Console.WriteLine(yol)
                 Dim govde As Byte() = Cevapla(yol)
                 Dim durum As String = If(govde Is Nothing, "404 Not Found", "200 OK")
                 If govde Is Nothing Then govde = New Byte() {}
@@ -47,7 +50,6 @@ Module OrderServer
                 Dim oge As Xml.XmlNode = doc.SelectSingleNode("//item[@type='orderID']")
                 If oge IsNot Nothing AndAlso oge.Attributes("text").Value = siparisNo AndAlso Not onaylananlar.Contains(dosya) Then
                     onaylananlar.Add(dosya)
-                    Console.WriteLine("OK " & siparisNo)
                 End If
             Next
             Return New Byte() {}
