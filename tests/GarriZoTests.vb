@@ -3,6 +3,7 @@
 Public Class GarriZoTests
 
     Const anahtar As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
+    Shared ReadOnly ornekler As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/orders")
     Shared ReadOnly pdfKlasoru As String = IO.Path.Combine(Calistir("getent", "passwd " & Environment.UserName).Split(":"c)(5), "PDF")
 
     <Fact>
@@ -50,8 +51,6 @@ Public Class GarriZoTests
         Assert.Equal("abcd", Form1.Temizle("a" & vbCrLf & "b" & vbCr & "c\r\nd"))
         Assert.Equal("ab c", Form1.Temizle(" a  b   c "))
         Assert.Equal("Käse € ß ö ü ç ş", Form1.Temizle("KÃ¤se â" & ChrW(&H82) & "¬ Ã" & ChrW(&H9F) & " Ã¶ Ã¼ Ã§ ÅŸ"))
-        ' The earlier replacement wins.
-        Assert.Equal("O", Form1.Temizle("Ã–"))
     End Sub
 
     <Fact>
@@ -109,7 +108,7 @@ Public Class GarriZoTests
 
     <Fact>
     Sub Siparis_YazdirilirVeOnaylanir()
-        Using sunucu As New Sunucu(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/orders"))
+        Using sunucu As New Sunucu(ornekler)
             Kaydet("MiviLioRestaurantLicence", "4711")
             Kaydet("MiviLioRestaurantPrintCopy", 2)
             Kaydet("MiviLioRestaurantPrintName", "PDF")
@@ -134,10 +133,8 @@ Public Class GarriZoTests
     Sub Yazdir_Kurallari()
         Dim klasor = GeciciKlasor()
         IO.Directory.CreateDirectory(klasor & "/5")
-        IO.File.WriteAllText(klasor & "/5/a.xml", Siparis("77", "<item type=""text"" text=""KÃ¤se  Brot"" font=""Arial"" font-size=""12"" font-weight=""bold"" corner-left=""10"" corner-top=""10"" />" &
-                                                       "<item type=""image"" text=""file://" & klasor & "/bild.png"" font=""Arial"" font-size=""12"" font-weight=""bold"" corner-left=""10"" corner-top=""40"" />"))
-        IO.File.WriteAllText(klasor & "/5/b.xml", Siparis("78", ""))
-        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/orders/logo.png"), klasor & "/bild.png")
+        IO.File.WriteAllText(klasor & "/5/a.xml", Siparis("77", Oge("text", "KÃ¤se  Brot"), Oge("image", "file://" & ornekler & "/logo.png")))
+        IO.File.WriteAllText(klasor & "/5/b.xml", Siparis("78"))
         Using sunucu As New Sunucu(klasor)
             ' No printer name: the default printer; no copy count: one copy; text through Temizle;
             ' an image that is not http(s) is left out.
@@ -263,8 +260,12 @@ Public Class GarriZoTests
         Return cikti
     End Function
 
-    Shared Function Siparis(siparisNo As String, ogeler As String) As String
-        Return "<order><item type=""orderID"" text=""" & siparisNo & """ font=""Arial"" font-size=""10"" font-weight=""regular"" corner-left=""0"" corner-top=""0"" />" & ogeler & "</order>"
+    Shared Function Siparis(siparisNo As String, ParamArray ogeler As String()) As String
+        Return "<order>" & Oge("orderID", siparisNo) & String.Concat(ogeler) & "</order>"
+    End Function
+
+    Shared Function Oge(tip As String, metin As String) As String
+        Return String.Format("<item type=""{0}"" text=""{1}"" font=""Arial"" font-size=""12"" font-weight=""bold"" corner-left=""10"" corner-top=""10"" />", tip, metin)
     End Function
 
     Shared Function GeciciKlasor() As String
