@@ -1,20 +1,16 @@
 Public Class Kopya
 
-    Dim anahtar As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
+    Dim anahtar As String = "HKEY_CURRENT_USER\SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
 
     Private Sub Kopya_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim rkApp = My.Computer.Registry.CurrentUser.CreateSubKey(anahtar)
-        nudKopya.Value = CInt(rkApp.GetValue("MiviLioRestaurantPrintCopy", 1))
-        rkApp.Close()
+        nudKopya.Value = CInt(My.Computer.Registry.GetValue(anahtar, "MiviLioRestaurantPrintCopy", 1))
 
     End Sub
 
     Private Sub btnKaydet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnKaydet.Click
 
-        Dim rkApp = My.Computer.Registry.CurrentUser.CreateSubKey(anahtar)
-        rkApp.SetValue("MiviLioRestaurantPrintCopy", CInt(nudKopya.Value))
-        rkApp.Close()
+        My.Computer.Registry.SetValue(anahtar, "MiviLioRestaurantPrintCopy", CInt(nudKopya.Value))
         Me.Close()
 
     End Sub

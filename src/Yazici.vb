@@ -1,6 +1,6 @@
 Public Class Yazici
 
-    Dim anahtar As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
+    Dim anahtar As String = "HKEY_CURRENT_USER\SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
 
     Private Sub Yazici_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -9,17 +9,13 @@ Public Class Yazici
             cmbYazici.Items.Add(yaziciAdi)
         Next
 
-        Dim rkApp = My.Computer.Registry.CurrentUser.CreateSubKey(anahtar)
-        cmbYazici.Text = rkApp.GetValue("MiviLioRestaurantPrintName", "").ToString()
-        rkApp.Close()
+        cmbYazici.Text = My.Computer.Registry.GetValue(anahtar, "MiviLioRestaurantPrintName", "")
 
     End Sub
 
     Private Sub btnKaydet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnKaydet.Click
 
-        Dim rkApp = My.Computer.Registry.CurrentUser.CreateSubKey(anahtar)
-        rkApp.SetValue("MiviLioRestaurantPrintName", cmbYazici.Text)
-        rkApp.Close()
+        My.Computer.Registry.SetValue(anahtar, "MiviLioRestaurantPrintName", cmbYazici.Text)
         Me.Close()
 
     End Sub
