@@ -4,7 +4,7 @@ Public Class GarriZoTests
 
     Const anahtar As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
     Shared ReadOnly ornekler As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/orders")
-    Shared ReadOnly pdfKlasoru As String = IO.Path.Combine(Calistir("getent", "passwd " & Environment.UserName).Split(":"c)(5), "PDF")
+    Shared ReadOnly pdfKlasoru As String = IO.Directory.CreateDirectory(IO.Path.Combine(Calistir("getent", "passwd " & Environment.UserName).Split(":"c)(5), "PDF")).FullName
 
     <Fact>
     Sub Baslat_PencereKaynaklarKayitVeTepsi()
