@@ -28,7 +28,7 @@ Module OrderServer
                 Dim durum As String = If(govde Is Nothing, "404 Not Found", "200 OK")
                 If govde Is Nothing Then govde = New Byte() {}
 
-                Dim baslik As Byte() = Text.Encoding.ASCII.GetBytes(String.Format("HTTP/1.1 {0}" & vbCrLf & "Content-Length: {1}" & vbCrLf & "Connection: close" & vbCrLf & vbCrLf, durum, govde.Length))
+                Dim baslik As Byte() = Text.Encoding.ASCII.GetBytes(String.Format("HTTP/1.1 {0}" & vbCrLf & "Content-Length: {1}" & vbCrLf & "Connection: close" & vbCrLf & "Proxy-Connection: close" & vbCrLf & vbCrLf, durum, govde.Length))
                 akis.Write(baslik, 0, baslik.Length)
                 akis.Write(govde, 0, govde.Length)
             End Using

@@ -116,7 +116,7 @@ Public Class GarriZoTests
             Dim f As New Form1
             f.Show()
             Dim basla = Now.AddSeconds(-1)
-            Tik(f)
+            Assert.Null(Tik(f))
             Assert.InRange(CDate(f.lblTarih.Text), basla, Now)
             Dim sayfalar = YeniPdfler(onceki, 2)
             For Each sayfa In sayfalar
@@ -144,7 +144,7 @@ Public Class GarriZoTests
             Dim onceki = IO.Directory.GetFiles(pdfKlasoru)
             Dim f As New Form1
             f.Show()
-            Tik(f)
+            Assert.Null(Tik(f))
             Dim sayfa = YeniPdfler(onceki, 1).Single()
             Assert.Contains("KäseBrot", Calistir("pdftotext", sayfa & " -"))
             Assert.Equal(0, ResimSayisi(sayfa))
@@ -153,18 +153,7 @@ Public Class GarriZoTests
             ' A printer that does not exist: the message box shows the failure, the order is not
             ' confirmed, and polling stays stopped.
             Kaydet("MiviLioRestaurantPrintName", "Nirgendwo")
-            Dim mesaj As String = Nothing
-            Dim kapatici As New Timer With {.Interval = 200}
-            AddHandler kapatici.Tick, Sub()
-                                          For Each k In Application.OpenForms.Cast(Of Form)().Where(Function(o) o.GetType().Name = "MessageBoxForm").ToList()
-                                              mesaj = k.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(k)
-                                              k.Close()
-                                          Next
-                                      End Sub
-            kapatici.Start()
-            Tik(f)
-            kapatici.Dispose()
-            Assert.False(String.IsNullOrEmpty(mesaj))
+            Assert.False(String.IsNullOrEmpty(Tik(f)))
             Assert.Equal("/PrintService/Order/5", sunucu.Istekler().Last())
             Assert.False(f.Timer1.Enabled)
             f.Dispose()
@@ -229,11 +218,23 @@ Public Class GarriZoTests
         f.Dispose()
     End Sub
 
-    ' Lets Timer1 tick once, as it does after its interval.
-    Shared Sub Tik(f As Form1)
+    ' Lets Timer1 tick once, as it does after its interval, and returns the text of the message box
+    ' that the tick showed, closing it.
+    Shared Function Tik(f As Form1) As String
+        Dim mesaj As String = Nothing
+        Dim kapatici As New Timer With {.Interval = 200}
+        AddHandler kapatici.Tick, Sub()
+                                      For Each k In Application.OpenForms.Cast(Of Form)().Where(Function(o) o.GetType().Name = "MessageBoxForm").ToList()
+                                          mesaj = k.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(k)
+                                          k.Close()
+                                      Next
+                                  End Sub
+        kapatici.Start()
         f.Timer1.Interval = 1
         Bekle(Function() f.Timer1.Interval <> 1)
-    End Sub
+        kapatici.Dispose()
+        Return mesaj
+    End Function
 
     Shared Sub Bekle(kosul As Func(Of Boolean))
         Dim sure = Stopwatch.StartNew()
