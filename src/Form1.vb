@@ -150,8 +150,8 @@ Public Class Form1
 
         Try
 
-            ' Polling is paused while printing. If anything below throws, the Start at the end is
-            ' skipped and polling stays stopped.
+            ' Polling is paused while printing, and starts again once the order is printed or the
+            ' error has been shown.
             Timer1.Stop()
 
             Dim pd As New PrintDocument
@@ -200,6 +200,7 @@ Public Class Form1
 
         Catch ex As Exception
             MsgBox(ex.Message)
+            Timer1.Start()
         End Try
 
     End Sub
@@ -316,6 +317,8 @@ Public Class Form1
                                             point = New Point(sAtributSolKose, sAtributUstKose)
                                             g.InterpolationMode = Drawing2D.InterpolationMode.High
                                             g.DrawImage(resim, point)
+                                            resim.Dispose()
+                                            wc.Dispose()
                                         End If
 
                                     Case "text"
@@ -334,6 +337,8 @@ Public Class Form1
             ' Only the message is kept. It reaches the MsgBox in Yazdir because Print raises it.
             Throw New Exception(ex.Message)
 
+        Finally
+            reader.Close()
         End Try
 
     End Sub
@@ -392,10 +397,10 @@ Public Class Form1
         data = Replace(data, "Ä±", "ı")
         data = Replace(data, "Ä°", "I")
         data = Replace(data, "Ä" & ChrW(&H9E), "G")
-        data = Replace(data, "Ãœ", "U")
+        data = Replace(data, "Ãœ", "Ü")
         data = Replace(data, "Å" & ChrW(&H9E), "Ş")
         data = Replace(data, "Ã‡", "Ç")
-        data = Replace(data, "Ã–", "O")
+        data = Replace(data, "Ã–", "Ö")
         data = Replace(data, "Ã¶", "o")
         data = Replace(data, "Ã–", "Ö")
         data = Replace(data, "Ãœ", "Ü")

@@ -151,11 +151,11 @@ Public Class GarriZoTests
             Assert.Equal("/PrintService/Order/OK/77", sunucu.Istekler().Last())
 
             ' A printer that does not exist: the message box shows the failure, the order is not
-            ' confirmed, and polling stays stopped.
+            ' confirmed, and polling goes on once the box is closed.
             Kaydet("MiviLioRestaurantPrintName", "Nirgendwo")
             Assert.False(String.IsNullOrEmpty(Tik(f)))
             Assert.Equal("/PrintService/Order/5", sunucu.Istekler().Last())
-            Assert.False(f.Timer1.Enabled)
+            Assert.True(f.Timer1.Enabled)
             f.Dispose()
         End Using
     End Sub
