@@ -41,13 +41,11 @@ Public Class Form1
     ''' </summary>
     Private Function GetSourceCode(ByVal url As String) As String
         Try
-            Dim sourceCode As String
             If My.Computer.Network.IsAvailable Then
                 Dim request As HttpWebRequest = HttpWebRequest.Create(url)
                 Dim response As HttpWebResponse = request.GetResponse()
                 Using stream As New StreamReader(response.GetResponseStream, Encoding.UTF8)
-                    sourceCode = stream.ReadToEnd
-                    Return sourceCode
+                    Return stream.ReadToEnd
                 End Using
 
             Else
@@ -174,7 +172,7 @@ Public Class Form1
 
             ' Copies are produced by calling Print in a loop, so the driver's own copy count stays
             ' at 1. A count of 0 or less prints nothing but still sends the confirmation.
-            pd.PrinterSettings.Copies = CType(1, Short)
+            pd.PrinterSettings.Copies = 1
 
             If YaziciAd.Length > 0 Then
                 pd.PrinterSettings.PrinterName = YaziciAd
@@ -351,11 +349,11 @@ Public Class Form1
 
         Try
             If rkApp.GetValue("MiviLioAtPrintService") Is Nothing Then
-                rkApp.SetValue("MiviLioAtPrintService", Application.ExecutablePath.ToString)
+                rkApp.SetValue("MiviLioAtPrintService", Application.ExecutablePath)
             Else
                 Dim sPath As String = CStr(rkApp.GetValue("MiviLioAtPrintService"))
-                If sPath <> Application.ExecutablePath.ToString Then
-                    rkApp.SetValue("MiviLioAtPrintService", Application.ExecutablePath.ToString)
+                If sPath <> Application.ExecutablePath Then
+                    rkApp.SetValue("MiviLioAtPrintService", Application.ExecutablePath)
                 End If
             End If
 
