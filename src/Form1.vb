@@ -127,7 +127,7 @@ Public Class Form1
         If LisansNo.Length > 0 Then
             If My.Computer.Network.IsAvailable Then
 
-                Url = [String].Format("http://printer.mivilio.example/PrintService/Order/{0}", LisansNo)
+                Url = String.Format("http://printer.mivilio.example/PrintService/Order/{0}", LisansNo)
                 ' Any non-empty reply counts as a new order. An empty string means no network, a
                 ' failed request or no order.
                 If GetSourceCode(Url) <> "" Then
@@ -187,7 +187,7 @@ Public Class Form1
 
                 Next
 
-                Dim OkUrl As String = [String].Format("http://printer.mivilio.example/PrintService/Order/OK/{0}", SiparisNo)
+                Dim OkUrl As String = String.Format("http://printer.mivilio.example/PrintService/Order/OK/{0}", SiparisNo)
 
                 GetSourceCode(OkUrl)
             Else
