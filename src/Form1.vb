@@ -218,7 +218,7 @@ Public Class Form1
         Try
             doc.Load(reader)
 
-            Dim myAttributeValue As Short = 0
+            Dim atributSayisi As Short = 0
             Dim sAtributTip As String = ""
             Dim sAtributMetin As String = ""
             Dim sAtributFont As String = "Arial"
@@ -243,24 +243,24 @@ Public Class Form1
                             Select Case attr.Name
 
                                 Case "type"
-                                    myAttributeValue += 1
+                                    atributSayisi += 1
                                     sAtributTip = attr.Value
 
 
                                 Case "text"
-                                    myAttributeValue += 1
+                                    atributSayisi += 1
                                     sAtributMetin = attr.Value
 
                                 Case "font"
-                                    myAttributeValue += 1
+                                    atributSayisi += 1
                                     sAtributFont = attr.Value
 
                                 Case "font-size"
-                                    myAttributeValue += 1
+                                    atributSayisi += 1
                                     sAtributFontBoyutu = attr.Value
 
                                 Case "font-weight"
-                                    myAttributeValue += 1
+                                    atributSayisi += 1
                                     Select Case attr.Value
 
                                         Case "regular"
@@ -278,11 +278,11 @@ Public Class Form1
 
 
                                 Case "corner-left"
-                                    myAttributeValue += 1
+                                    atributSayisi += 1
                                     sAtributSolKose = attr.Value
 
                                 Case "corner-top"
-                                    myAttributeValue += 1
+                                    atributSayisi += 1
                                     sAtributUstKose = attr.Value
 
                             End Select
@@ -291,9 +291,9 @@ Public Class Form1
                             ' counter is not reset per element. An item therefore needs all seven
                             ' attributes, and any recognised ones after the seventh count toward
                             ' the next item.
-                            If myAttributeValue = 7 Then
+                            If atributSayisi = 7 Then
 
-                                myAttributeValue = 0
+                                atributSayisi = 0
 
                                 Select Case sAtributTip
 
