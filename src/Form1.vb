@@ -229,16 +229,16 @@ Public Class Form1
 
             ' Every element in the document is visited, but only those named "item" are drawn;
             ' nesting does not matter.
-            For Each pageAsXmlElement As XmlElement In doc.SelectNodes("//*")
+            For Each eleman As XmlElement In doc.SelectNodes("//*")
 
-                Select Case pageAsXmlElement.Name
+                Select Case eleman.Name
 
                     Case "item"
 
                         Dim resim As Bitmap
                         Dim point As Point
 
-                        For Each attr As XmlAttribute In pageAsXmlElement.Attributes
+                        For Each attr As XmlAttribute In eleman.Attributes
 
                             Select Case attr.Name
 
